@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="ScreeningPendingList.aspx.vb" Inherits="BloodBank_ScreeningPendingList" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="ScreeningPendingList.aspx.vb" Inherits="BloodBank_ScreeningPendingList" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -35,29 +35,6 @@
             bloodGroup,
             component,
             bloodVolume;
-
-            if (strtDate == null || strtDate == "") {
-                MessageAlert("Message!","Please Select Start Date");
-                $("#ContentPlaceHolder1_txtpathStartDate").focus();
-                return false;
-
-            }
-            else if (enDate == null || enDate == "") {
-                MessageAlert("Message!","Please Select End Date");
-                $("#ContentPlaceHolder1_txtpathEndDate").focus();
-                return false;
-
-            }
-            else {
-                var vdate3 = new Date(strtDate);
-                var todate3 = new Date(enDate);
-
-                if (vdate3 > todate3) {
-                   MessageAlert("Message!","End date should be greater than or equal to Start date");
-
-                    return false;
-                }
-            }
 
             $("#divLoadMessage").show();
         
@@ -232,7 +209,7 @@
             </ProgressTemplate>
         </asp:UpdateProgress>
         
-        <asp:UpdatePanel ID="UPDpanel" runat="server" style="width : 100%; height: 100%; box-sizing: border-box;">
+        <asp:UpdatePanel ID="UPDpanel" runat="server">
                             <ContentTemplate>
                                  <div style="display: block;">
                                     <table style="width: 100%; display: none">
