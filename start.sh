@@ -12,7 +12,7 @@ as_postgres() { runuser -u postgres -- psql -qtAX "$@"; }
     as_postgres -c "CREATE ROLE bloodbank LOGIN PASSWORD 'bloodbank'"
 [ "$(as_postgres -c "SELECT 1 FROM pg_database WHERE datname = 'bloodbank'")" = 1 ] ||
     as_postgres -c "CREATE DATABASE bloodbank OWNER bloodbank"
-PGPASSWORD=bloodbank psql -qX -v ON_ERROR_STOP=1 -h 127.0.0.1 -U bloodbank -d bloodbank -f db/schema.sql
+PGPASSWORD=bloodbank PGOPTIONS="-c client_min_messages=warning" psql -qX -v ON_ERROR_STOP=1 -h 127.0.0.1 -U bloodbank -d bloodbank -f db/schema.sql
 
 npm ci --silent
 dotnet build src/App.vbproj -nologo -v quiet
