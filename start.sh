@@ -24,10 +24,10 @@ PATH="$root/stubs:$PATH" fastcgi-mono-server4 --applications=/:"$root/src" --soc
 nginx -p "$root/" -c stubs/nginx.conf -e .run/nginx-error.log &
 
 # The first request compiles the page, which takes a while.
-for _ in $(seq 120); do
-    curl -sf -o /dev/null "$address" && break
+tries=0
+until curl -sf -o /dev/null "$address"; do
+    (( ++tries < 120 )) || { echo "The page did not answer; see .run/" >&2; exit 1; }
     sleep 1
 done
-curl -sf -o /dev/null "$address" || { echo "The page did not answer; see .run/" >&2; exit 1; }
 echo "The page is served at $address (Ctrl+C stops it)"
 wait
