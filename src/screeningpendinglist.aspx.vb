@@ -110,6 +110,7 @@ Public Partial Class BloodBank_ScreeningPendingList
         Catch ex As Exception
             Dim objGenFunc As New GenFunction
             objGenFunc.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Pending list could not be loaded');", True)
         End Try
     End Sub
 
