@@ -89,7 +89,6 @@ Public Partial Class BloodBank_ScreeningPendingList
                     Exit Sub
                 End If
             End If
-            dtTable = New DataTable
             dtTable = objBloodBankBLL.RePendingScreeingBags(Me.txtRackName.Value.Trim(), "PR", "", Trim(Session("HoCode")), Trim(txtBagNo.Value), Trim(txtSegmentNo.Value), Trim(txtLotNo.Value), Trim(txtBloodGroup.Value), Trim(Me.txtSearchComponent.Value), Trim(Me.txtSearchloodVolume.Value), Trim(Me.txtRackName.Value))
             If dtTable.Rows.Count > 0 Then
                 rptPendingList.DataSource = dtTable
