@@ -107,8 +107,7 @@ Public Partial Class BloodBank_ScreeningPendingList
                 Me.RunScript("$('#divPendingList').hide();", True)
             End If
         Catch ex As Exception
-            Dim objGenFunc As New GenFunction
-            objGenFunc.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Pending list could not be loaded');", True)
         End Try
     End Sub
